@@ -1,0 +1,154 @@
+Imports Player = SerialMediaPlayer.SerialMediaPlayer
+Imports WMPLib
+
+' The jobs of ../shared/JOBS.md, run through the form as the program joins it, with the player stand-in.
+Public Class PlayerTests
+    Implements IDisposable
+    Private ReadOnly sRoot As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If IO.Directory.Exists(sRoot) Then IO.Directory.Delete(sRoot, True)
+    End Sub
+
+    ' Makes the given files (paths relative to a new temporary folder) and returns their full paths.
+    Private Function MakeFiles(ParamArray sNames() As String) As String()
+        Return sNames.Select(Function(s)
+                                 Dim sPath = IO.Path.Combine(sRoot, s)
+                                 IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(sPath))
+                                 IO.File.WriteAllText(sPath, "")
+                                 Return sPath
+                             End Function).ToArray()
+    End Function
+
+    Private Shared Function NewPlayer() As Player
+        Dim f As New Player
+        f.Show()
+        Return f
+    End Function
+
+    ' Drops the paths onto the window, as the drag-and-drop of the desktop does.
+    Private Shared Sub Drop(ByVal f As Form, ParamArray sPaths() As String)
+        Dim e As New DragEventArgs(New DataObject(DataFormats.FileDrop, sPaths), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
+        GetType(Form).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {e})
+    End Sub
+
+    ' Runs the message loop until the condition holds or the seconds have passed.
+    Private Shared Function WaitFor(ByVal bDone As Func(Of Boolean), ByVal dSeconds As Double) As Boolean
+        Dim dtEnd = Now.AddSeconds(dSeconds)
+        Do Until bDone() OrElse Now > dtEnd
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Return bDone()
+    End Function
+
+    <Fact>
+    Public Sub Job1_StartOpensTheWindowWithItsIcon()
+        Dim p = Process.Start("mono", """" & GetType(Player).Assembly.Location & """")
+        Assert.False(p.WaitForExit(4000))
+        p.Kill()
+        Using f = NewPlayer()
+            Assert.Equal(32, f.Icon.Width)
+            Assert.Same(f.SplitContainer1.Panel1, f.AxWindowsMediaPlayer1.Parent)
+            Assert.Same(f.SplitContainer1.Panel2, f.ListBox1.Parent)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Job4_SelectingAnItemPlaysIt()
+        Dim sFiles = MakeFiles("a.mp4", "b.mp4")
+        Using f = NewPlayer()
+            Drop(f, sRoot)
+            Assert.Equal(sFiles(0), f.AxWindowsMediaPlayer1.URL)
+            f.ListBox1.SelectedIndex = 1
+            Assert.Equal(sFiles(1), f.AxWindowsMediaPlayer1.URL)
+            Assert.Equal(WMPPlayState.wmppsPlaying, f.AxWindowsMediaPlayer1.playState)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Job5_PlaysOnAndStopsAfterTheLast()
+        Dim sFiles = MakeFiles("a.mp4", "b.mp4")
+        Using f = NewPlayer()
+            Drop(f, sRoot)
+            Assert.True(WaitFor(Function() f.AxWindowsMediaPlayer1.URL = sFiles(1), 5))
+            Assert.True(WaitFor(Function() f.AxWindowsMediaPlayer1.playState = WMPPlayState.wmppsMediaEnded, 5))
+            WaitFor(Function() False, 0.5)
+            Assert.Equal(1, f.ListBox1.SelectedIndex)
+            Assert.Equal(WMPPlayState.wmppsMediaEnded, f.AxWindowsMediaPlayer1.playState)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Job6_FullScreenWhilePlayingOrAtTheNextStart()
+        MakeFiles("a.mp4")
+        Using f = NewPlayer()
+            Drop(f, sRoot)
+            f.chkIsFullScreen.Checked = True
+            Assert.True(f.AxWindowsMediaPlayer1.fullScreen)
+            Assert.True(WaitFor(Function() f.AxWindowsMediaPlayer1.playState = WMPPlayState.wmppsMediaEnded, 5))
+            f.chkIsFullScreen.Checked = False
+            Assert.True(f.AxWindowsMediaPlayer1.fullScreen)
+            Drop(f, sRoot)
+            Assert.False(f.AxWindowsMediaPlayer1.fullScreen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Job7_WheelMovesVolumeBy12Within0To100()
+        Using f = NewPlayer()
+            Dim oWheel = GetType(Form).GetMethod("OnMouseWheel", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Dim iStart As Integer = f.AxWindowsMediaPlayer1.settings.volume
+            oWheel.Invoke(f, {New MouseEventArgs(MouseButtons.None, 0, 0, 0, 120)})
+            Assert.Equal(iStart + 12, f.AxWindowsMediaPlayer1.settings.volume)
+            oWheel.Invoke(f, {New MouseEventArgs(MouseButtons.None, 0, 0, 0, 1200)})
+            Assert.Equal(100, f.AxWindowsMediaPlayer1.settings.volume)
+            oWheel.Invoke(f, {New MouseEventArgs(MouseButtons.None, 0, 0, 0, -1200)})
+            Assert.Equal(0, f.AxWindowsMediaPlayer1.settings.volume)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Job8_FilterTakesListedExtensionsInAnyCaseDeepInPathOrder()
+        Dim sFiles = MakeFiles("b.MP4", "c.avi", "d.txt", "e.mp4.txt", "a/z.Wmv")
+        Dim sFilter = Global.SerialMediaPlayer.My.MySettings.Default.FileNameFilter
+        Global.SerialMediaPlayer.My.MySettings.Default.FileNameFilter = "mp4,WMV"
+        Try
+            Assert.Equal({sFiles(4), sFiles(0)}, New Player().GetFilesMostDeep(sRoot, ""))
+        Finally
+            Global.SerialMediaPlayer.My.MySettings.Default.FileNameFilter = sFilter
+        End Try
+    End Sub
+
+    ' Presses 関連付, sets the checks in the dialog that it opens and presses OK; returns the checks found.
+    Private Shared Function Associate(ByVal f As Player, ParamArray sChecked() As String) As String()
+        Dim sFound() As String = Nothing
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               t.Stop()
+                               Dim d = Application.OpenForms.OfType(Of ExtentionSetting).Single()
+                               sFound = d.CheckedListBox1.CheckedItems.Cast(Of String).ToArray()
+                               For i = 0 To d.CheckedListBox1.Items.Count - 1
+                                   d.CheckedListBox1.SetItemChecked(i, sChecked.Contains(d.CheckedListBox1.Items(i)))
+                               Next
+                               d.cmdOK.PerformClick()
+                           End Sub
+        t.Start()
+        f.cmdExtension.PerformClick()
+        Return sFound
+    End Function
+
+    <Fact>
+    Public Sub Job9_AssociationDialogSetsAndReleasesCurrentUserExtensions()
+        ' Mono keeps HKEY_CURRENT_USER under $HOME/.mono/registry: the test command gives a new HOME.
+        Dim sClasses = "HKEY_CURRENT_USER\Software\Classes\"
+        Using f = NewPlayer()
+            Assert.Empty(Associate(f, "mp4", "avi"))
+            Assert.Equal("SerialMediaPlayer", Microsoft.Win32.Registry.GetValue(sClasses & ".mp4", "", Nothing))
+            Assert.Equal("""" & Application.ExecutablePath & """ ""%1""", Microsoft.Win32.Registry.GetValue(sClasses & "SerialMediaPlayer\shell\open\command", "", Nothing))
+            Assert.Equal({"mp4", "avi"}, Associate(f, "mp4"))
+            Assert.Equal("", Microsoft.Win32.Registry.GetValue(sClasses & ".avi", "", ""))
+            Assert.Equal({"mp4"}, Associate(f))
+        End Using
+    End Sub
+End Class
