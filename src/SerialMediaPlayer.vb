@@ -35,18 +35,18 @@ Public Class SerialMediaPlayer
         Dim sTmp(0) As String, sTargetFile As String
         If sFileNames.Length = 1 And _
            System.IO.File.Exists(sFileNames(0)) = True Then
-            ' Splits at the last backslash, so "C:\v\a.mp4" gives the folder "C:\v" and the target
-            ' "a.mp4". The whole folder tree is loaded, then the dropped file is picked from it.
-            sTmp(0) = sFileNames(0).Substring(0, sFileNames(0).LastIndexOf("\"))
-            sTargetFile = sFileNames(0).Substring(sFileNames(0).LastIndexOf("\") + 1)
+            ' Splits at the last separator, so "/v/a.mp4" gives the folder "/v". The whole folder tree
+            ' is loaded, then the given file itself is picked from it.
+            sTmp(0) = sFileNames(0).Substring(0, sFileNames(0).LastIndexOf(System.IO.Path.DirectorySeparatorChar))
+            sTargetFile = sFileNames(0)
             Call getFileNames(sTmp)
 
 
             For i As Integer = 0 To ListBox1.Items.Count - 1
-                ' Only the name is compared, so if subfolders hold the same name, the first one in
-                ' sorted order is chosen. Setting SelectedIndex starts playback through
+                ' The full path kept for item i (dtList row i) is compared, so a same-named file in a
+                ' subfolder is not chosen. Setting SelectedIndex starts playback through
                 ' SelectedIndexChanged.
-                If ListBox1.Items(i) = sTargetFile Then
+                If dtList.Rows(i).Item("FullPath") = sTargetFile Then
                     ListBox1.SelectedIndex = i
                     Exit For
                 End If
@@ -89,7 +89,7 @@ Public Class SerialMediaPlayer
 
             For j As Integer = 0 To files.Length - 1
                 If System.IO.File.Exists(files(j)) Then
-                    Num = files(j).LastIndexOf("\")
+                    Num = files(j).LastIndexOf(System.IO.Path.DirectorySeparatorChar)
                     If Num > -1 And Num <= files(j).Length - 1 Then
                         Name = files(j).Substring(Num + 1)
                     Else
