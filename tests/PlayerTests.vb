@@ -55,6 +55,52 @@ Public Class PlayerTests
     End Sub
 
     <Fact>
+    Public Sub Job2_LoadOpensTheFolderOfTheFirstArgumentAndPlaysThatFile()
+        ' The runner's first argument is this test assembly, an existing file: with "dll" as the
+        ' filter, Load opens it as the program opens the file it is given.
+        Dim sFilter = Global.SerialMediaPlayer.My.MySettings.Default.FileNameFilter
+        Global.SerialMediaPlayer.My.MySettings.Default.FileNameFilter = "dll"
+        Try
+            Using f = NewPlayer()
+                Assert.Equal(Environment.GetCommandLineArgs()(1), f.AxWindowsMediaPlayer1.URL)
+                Assert.Equal(IO.Path.GetFileName(f.AxWindowsMediaPlayer1.URL), f.ListBox1.SelectedItem)
+                Assert.True(f.ListBox1.Items.Count > 1)
+            End Using
+        Finally
+            Global.SerialMediaPlayer.My.MySettings.Default.FileNameFilter = sFilter
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job2_OneFileSelectsThatFileNotASameNamedOneInASubfolder()
+        Dim sFiles = MakeFiles("z.mp4", "m.wmv", "a/z.mp4")
+        Using f = NewPlayer()
+            Drop(f, sFiles(0))
+            Assert.Equal({"z.mp4", "m.wmv", "z.mp4"}, f.ListBox1.Items.Cast(Of String))
+            Assert.Equal(2, f.ListBox1.SelectedIndex)
+            Assert.Equal(sFiles(0), f.AxWindowsMediaPlayer1.URL)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Job3_SeveralFilesAndFoldersReplaceTheListAndTheFirstPlays()
+        Dim sFiles = MakeFiles("x.mp4", "y.mp4", "f/b.wmv", "f/a.avi", "f/c.txt")
+        Using f = NewPlayer()
+            Drop(f, sFiles(1))
+            Drop(f, sFiles(0), IO.Path.Combine(sRoot, "f"))
+            Assert.Equal({"x.mp4", "a.avi", "b.wmv"}, f.ListBox1.Items.Cast(Of String))
+            Assert.Equal(sFiles(0), f.AxWindowsMediaPlayer1.URL)
+            Dim oEnter = GetType(Form).GetMethod("OnDragEnter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Dim eFiles As New DragEventArgs(New DataObject(DataFormats.FileDrop, sFiles), 0, 0, 0, DragDropEffects.All, DragDropEffects.None)
+            Dim eText As New DragEventArgs(New DataObject(DataFormats.Text, "x.mp4"), 0, 0, 0, DragDropEffects.All, DragDropEffects.Copy)
+            oEnter.Invoke(f, {eFiles})
+            oEnter.Invoke(f, {eText})
+            Assert.Equal(DragDropEffects.Copy, eFiles.Effect)
+            Assert.Equal(DragDropEffects.None, eText.Effect)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Job4_SelectingAnItemPlaysIt()
         Dim sFiles = MakeFiles("a.mp4", "b.mp4")
         Using f = NewPlayer()
