@@ -5,7 +5,6 @@
 Namespace WMPLib
     Public Enum WMPPlayState
         wmppsUndefined = 0
-        wmppsStopped = 1
         wmppsPlaying = 3
         wmppsMediaEnded = 8
         wmppsReady = 10
@@ -41,10 +40,6 @@ End Namespace
 
 Namespace AxWMPLib
     Public Class _WMPOCXEvents_PlayStateChangeEvent
-        Public newState As Integer
-        Public Sub New(ByVal state As Integer)
-            newState = state
-        End Sub
     End Class
 
     Public Delegate Sub _WMPOCXEvents_PlayStateChangeEventHandler(ByVal sender As Object, ByVal e As _WMPOCXEvents_PlayStateChangeEvent)
@@ -92,7 +87,7 @@ Namespace AxWMPLib
             tmEnd.Enabled = (state = WMPLib.WMPPlayState.wmppsPlaying)
             _playState = state
             Invalidate()
-            RaiseEvent PlayStateChange(Me, New _WMPOCXEvents_PlayStateChangeEvent(state))
+            RaiseEvent PlayStateChange(Me, New _WMPOCXEvents_PlayStateChangeEvent())
         End Sub
 
         Private Sub tmEnd_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmEnd.Tick
