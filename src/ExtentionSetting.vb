@@ -16,11 +16,13 @@ Public Class ExtentionSetting
     ' Associates the checked extensions and releases the unchecked ones that point at this program.
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         Dim sExt As String
+        If CheckedListBox1.CheckedItems.Count > 0 Then
+            My.Computer.Registry.CurrentUser.CreateSubKey(sClasses & sProgID & "\shell\open\command").SetValue("", """" & Application.ExecutablePath & """ ""%1""")
+        End If
         For i As Integer = 0 To CheckedListBox1.Items.Count - 1
             sExt = CheckedListBox1.Items(i)
             If CheckedListBox1.GetItemChecked(i) Then
                 My.Computer.Registry.CurrentUser.CreateSubKey(sClasses & "." & sExt).SetValue("", sProgID)
-                My.Computer.Registry.CurrentUser.CreateSubKey(sClasses & sProgID & "\shell\open\command").SetValue("", """" & Application.ExecutablePath & """ ""%1""")
             ElseIf isAssociated(sExt) Then
                 My.Computer.Registry.CurrentUser.OpenSubKey(sClasses & "." & sExt, True).DeleteValue("")
             End If
