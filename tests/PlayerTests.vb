@@ -42,6 +42,18 @@ Public Class PlayerTests
         Return bDone()
     End Function
 
+    ' Runs the check with My.Settings.FileNameFilter set to sFilter, then puts the setting back.
+    Private Shared Sub WithFilter(ByVal sFilter As String, ByVal check As Action)
+        Dim oSettings = Global.SerialMediaPlayer.My.MySettings.Default
+        Dim sSaved = oSettings.FileNameFilter
+        oSettings.FileNameFilter = sFilter
+        Try
+            check()
+        Finally
+            oSettings.FileNameFilter = sSaved
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Job1_StartOpensTheWindowWithItsIcon()
         Dim p = Process.Start("mono", """" & GetType(Player).Assembly.Location & """")
@@ -58,17 +70,13 @@ Public Class PlayerTests
     Public Sub Job2_LoadOpensTheFolderOfTheFirstArgumentAndPlaysThatFile()
         ' The runner's first argument is this test assembly, an existing file: with "dll" as the
         ' filter, Load opens it as the program opens the file it is given.
-        Dim sFilter = Global.SerialMediaPlayer.My.MySettings.Default.FileNameFilter
-        Global.SerialMediaPlayer.My.MySettings.Default.FileNameFilter = "dll"
-        Try
-            Using f = NewPlayer()
-                Assert.Equal(Environment.GetCommandLineArgs()(1), f.AxWindowsMediaPlayer1.URL)
-                Assert.Equal(IO.Path.GetFileName(f.AxWindowsMediaPlayer1.URL), f.ListBox1.SelectedItem)
-                Assert.True(f.ListBox1.Items.Count > 1)
-            End Using
-        Finally
-            Global.SerialMediaPlayer.My.MySettings.Default.FileNameFilter = sFilter
-        End Try
+        WithFilter("dll", Sub()
+                              Using f = NewPlayer()
+                                  Assert.Equal(Environment.GetCommandLineArgs()(1), f.AxWindowsMediaPlayer1.URL)
+                                  Assert.Equal(IO.Path.GetFileName(f.AxWindowsMediaPlayer1.URL), f.ListBox1.SelectedItem)
+                                  Assert.True(f.ListBox1.Items.Count > 1)
+                              End Using
+                          End Sub)
     End Sub
 
     <Fact>
@@ -157,13 +165,7 @@ Public Class PlayerTests
     <Fact>
     Public Sub Job8_FilterTakesListedExtensionsInAnyCaseDeepInPathOrder()
         Dim sFiles = MakeFiles("b.MP4", "c.avi", "d.txt", "e.mp4.txt", "a/z.Wmv")
-        Dim sFilter = Global.SerialMediaPlayer.My.MySettings.Default.FileNameFilter
-        Global.SerialMediaPlayer.My.MySettings.Default.FileNameFilter = "mp4,WMV"
-        Try
-            Assert.Equal({sFiles(4), sFiles(0)}, New Player().GetFilesMostDeep(sRoot, ""))
-        Finally
-            Global.SerialMediaPlayer.My.MySettings.Default.FileNameFilter = sFilter
-        End Try
+        WithFilter("mp4,WMV", Sub() Assert.Equal({sFiles(4), sFiles(0)}, New Player().GetFilesMostDeep(sRoot, "")))
     End Sub
 
     ' Presses 関連付, sets the checks in the dialog that it opens and presses OK; returns the checks found.
