@@ -109,6 +109,8 @@ Public Class SerialMediaPlayer
         Dim index As Integer
         Dim sCurrentFileName As String
         index = ListBox1.SelectedIndex
+        ' Clearing the list for a new load leaves no selection (-1) and no row to play.
+        If index < 0 Then Exit Sub
         ' Relies on row i matching list item i, as set up in getFileNames.
         sCurrentFileName = dtList.Rows(index).Item("FullPath")
         AxWindowsMediaPlayer1.URL = sCurrentFileName
