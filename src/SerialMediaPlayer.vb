@@ -186,8 +186,13 @@ Public Class SerialMediaPlayer
 
         'サブフォルダの列挙
         For Each stDir As String In System.IO.Directory.GetDirectories(stRootPath)
-            Dim lstFiles() As String = GetFilesMostDeep(stDir, stPattern)
+            Dim lstFiles() As String = Nothing
             '再帰呼び出し
+            ' A subfolder that can't be read (access denied) is skipped.
+            Try
+                lstFiles = GetFilesMostDeep(stDir, stPattern)
+            Catch ex As UnauthorizedAccessException
+            End Try
             If Not lstFiles Is Nothing Then
                 coHitList.AddRange(lstFiles)
             End If
