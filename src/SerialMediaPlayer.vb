@@ -229,6 +229,7 @@ Public Class SerialMediaPlayer
     Private Sub cmdExtension_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExtension.Click
         Dim oExtentionSetting As New ExtentionSetting
         oExtentionSetting.ShowDialog()
+        oExtentionSetting.Dispose()
 
     End Sub
 End Class
