@@ -17,9 +17,10 @@ Public Class SerialMediaPlayer
         Dim sFileNames(), sTemp(0) As String
         sFileNames = System.Environment.GetCommandLineArgs
         If sFileNames.Length > 1 Then
-            ' Only the first argument is used, and only when it is an existing file.
+            ' Only the first argument is used, and only when it is an existing file. A name relative to
+            ' the current folder is made full, so that fileLoad finds its folder.
             If System.IO.File.Exists(sFileNames(1)) Then
-                sTemp(0) = sFileNames(1)
+                sTemp(0) = System.IO.Path.GetFullPath(sFileNames(1))
                 fileLoad(sTemp)
             End If
         End If

@@ -77,6 +77,12 @@ Public Class PlayerTests
                                   Assert.True(f.ListBox1.Items.Count > 1)
                               End Using
                           End Sub)
+        ' A bare file name, relative to the folder the program starts in.
+        Dim oStart As New ProcessStartInfo("mono", """" & GetType(Player).Assembly.Location & """ z.mp4") With {
+            .UseShellExecute = False, .WorkingDirectory = IO.Path.GetDirectoryName(MakeFiles("z.mp4")(0))}
+        Dim p = Process.Start(oStart)
+        Assert.False(p.WaitForExit(4000))
+        p.Kill()
     End Sub
 
     <Fact>
