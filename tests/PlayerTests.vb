@@ -54,11 +54,18 @@ Public Class PlayerTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub Job1_StartOpensTheWindowWithItsIcon()
-        Dim p = Process.Start("mono", """" & GetType(Player).Assembly.Location & """")
+    ' Starts the program in the folder with the argument after the program's path, checks that it is
+    ' still running 4 seconds later, then ends it.
+    Private Shared Sub StartStaysUp(ByVal sArgument As String, ByVal sFolder As String)
+        Dim p = Process.Start(New ProcessStartInfo("mono", """" & GetType(Player).Assembly.Location & """ " & sArgument) With {
+            .UseShellExecute = False, .WorkingDirectory = sFolder})
         Assert.False(p.WaitForExit(4000))
         p.Kill()
+    End Sub
+
+    <Fact>
+    Public Sub Job1_StartOpensTheWindowWithItsIcon()
+        StartStaysUp("", Environment.CurrentDirectory)
         Using f = NewPlayer()
             Assert.Equal(32, f.Icon.Width)
             Assert.Same(f.SplitContainer1.Panel1, f.AxWindowsMediaPlayer1.Parent)
@@ -78,11 +85,7 @@ Public Class PlayerTests
                               End Using
                           End Sub)
         ' A bare file name, relative to the folder the program starts in.
-        Dim oStart As New ProcessStartInfo("mono", """" & GetType(Player).Assembly.Location & """ z.mp4") With {
-            .UseShellExecute = False, .WorkingDirectory = IO.Path.GetDirectoryName(MakeFiles("z.mp4")(0))}
-        Dim p = Process.Start(oStart)
-        Assert.False(p.WaitForExit(4000))
-        p.Kill()
+        StartStaysUp("z.mp4", IO.Path.GetDirectoryName(MakeFiles("z.mp4")(0)))
     End Sub
 
     <Fact>
