@@ -1,7 +1,7 @@
 Imports Player = SerialMediaPlayer.SerialMediaPlayer
 Imports WMPLib
 
-' The jobs of ../shared/JOBS.md, run through the form as the program joins it, with the player stand-in.
+' The player's uses, run through the form as the program puts it together, with the player stand-in.
 Public Class PlayerTests
     Implements IDisposable
     Private ReadOnly sRoot As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
@@ -64,7 +64,7 @@ Public Class PlayerTests
     End Sub
 
     <Fact>
-    Public Sub Job1_StartOpensTheWindowWithItsIcon()
+    Public Sub StartOpensTheWindowWithItsIcon()
         StartStaysUp("", Environment.CurrentDirectory)
         Using f = NewPlayer()
             Assert.Equal(32, f.Icon.Width)
@@ -74,7 +74,7 @@ Public Class PlayerTests
     End Sub
 
     <Fact>
-    Public Sub Job2_LoadOpensTheFolderOfTheFirstArgumentAndPlaysThatFile()
+    Public Sub LoadOpensTheFolderOfTheFirstArgumentAndPlaysThatFile()
         ' The runner's first argument is this test assembly, an existing file: with "dll" as the
         ' filter, Load opens it as the program opens the file it is given.
         WithFilter("dll", Sub()
@@ -89,7 +89,7 @@ Public Class PlayerTests
     End Sub
 
     <Fact>
-    Public Sub Job2_OneFileSelectsThatFileNotASameNamedOneInASubfolder()
+    Public Sub OneFileSelectsThatFileNotASameNamedOneInASubfolder()
         Dim sFiles = MakeFiles("z.mp4", "m.wmv", "a/z.mp4")
         Using f = NewPlayer()
             Drop(f, sFiles(0))
@@ -100,7 +100,7 @@ Public Class PlayerTests
     End Sub
 
     <Fact>
-    Public Sub Job3_SeveralFilesAndFoldersReplaceTheListAndTheFirstPlays()
+    Public Sub SeveralFilesAndFoldersReplaceTheListAndTheFirstPlays()
         Dim sFiles = MakeFiles("x.mp4", "y.mp4", "f/b.wmv", "f/a.avi", "f/c.txt")
         Using f = NewPlayer()
             Drop(f, sFiles(1))
@@ -118,7 +118,7 @@ Public Class PlayerTests
     End Sub
 
     <Fact>
-    Public Sub Job4_SelectingAnItemPlaysIt()
+    Public Sub SelectingAnItemPlaysIt()
         Dim sFiles = MakeFiles("a.mp4", "b.mp4")
         Using f = NewPlayer()
             Drop(f, sRoot)
@@ -130,7 +130,7 @@ Public Class PlayerTests
     End Sub
 
     <Fact>
-    Public Sub Job5_PlaysOnAndStopsAfterTheLast()
+    Public Sub PlaysOnAndStopsAfterTheLast()
         Dim sFiles = MakeFiles("a.mp4", "b.mp4")
         Using f = NewPlayer()
             Drop(f, sRoot)
@@ -143,7 +143,7 @@ Public Class PlayerTests
     End Sub
 
     <Fact>
-    Public Sub Job6_FullScreenWhilePlayingOrAtTheNextStart()
+    Public Sub FullScreenWhilePlayingOrAtTheNextStart()
         MakeFiles("a.mp4")
         Using f = NewPlayer()
             Drop(f, sRoot)
@@ -158,7 +158,7 @@ Public Class PlayerTests
     End Sub
 
     <Fact>
-    Public Sub Job7_WheelMovesVolumeBy12Within0To100()
+    Public Sub WheelMovesVolumeBy12Within0To100()
         Using f = NewPlayer()
             Dim oWheel = GetType(Form).GetMethod("OnMouseWheel", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             Dim iStart As Integer = f.AxWindowsMediaPlayer1.settings.volume
@@ -172,7 +172,7 @@ Public Class PlayerTests
     End Sub
 
     <Fact>
-    Public Sub Job8_FilterTakesListedExtensionsInAnyCaseDeepInPathOrder()
+    Public Sub FilterTakesListedExtensionsInAnyCaseDeepInPathOrder()
         Dim sFiles = MakeFiles("b.MP4", "c.avi", "d.txt", "e.mp4.txt", "a/z.Wmv")
         WithFilter("mp4,WMV", Sub() Assert.Equal({sFiles(4), sFiles(0)}, New Player().GetFilesMostDeep(sRoot, "")))
     End Sub
@@ -196,7 +196,7 @@ Public Class PlayerTests
     End Function
 
     <Fact>
-    Public Sub Job9_AssociationDialogSetsAndReleasesCurrentUserExtensions()
+    Public Sub AssociationDialogSetsAndReleasesCurrentUserExtensions()
         ' Mono keeps HKEY_CURRENT_USER under $HOME/.mono/registry: the test command gives a new HOME.
         Dim sClasses = "HKEY_CURRENT_USER\Software\Classes\"
         Using f = NewPlayer()
