@@ -29,7 +29,12 @@ Public Class PlayerTests
     ' Drops the paths onto the window, as the drag-and-drop of the desktop does.
     Private Shared Sub Drop(ByVal f As Form, ParamArray sPaths() As String)
         Dim e As New DragEventArgs(New DataObject(DataFormats.FileDrop, sPaths), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
-        GetType(Form).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {e})
+        Raise(f, "OnDragDrop", e)
+    End Sub
+
+    ' Calls the form's protected On<event> method, as the window does when the event comes.
+    Private Shared Sub Raise(ByVal f As Form, ByVal sMethod As String, ByVal e As EventArgs)
+        GetType(Form).GetMethod(sMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {e})
     End Sub
 
     ' Runs the message loop until the condition holds or the seconds have passed.
@@ -107,11 +112,10 @@ Public Class PlayerTests
             Drop(f, sFiles(0), IO.Path.Combine(sRoot, "f"))
             Assert.Equal({"x.mp4", "a.avi", "b.wmv"}, f.ListBox1.Items.Cast(Of String))
             Assert.Equal(sFiles(0), f.AxWindowsMediaPlayer1.URL)
-            Dim oEnter = GetType(Form).GetMethod("OnDragEnter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             Dim eFiles As New DragEventArgs(New DataObject(DataFormats.FileDrop, sFiles), 0, 0, 0, DragDropEffects.All, DragDropEffects.None)
             Dim eText As New DragEventArgs(New DataObject(DataFormats.Text, "x.mp4"), 0, 0, 0, DragDropEffects.All, DragDropEffects.Copy)
-            oEnter.Invoke(f, {eFiles})
-            oEnter.Invoke(f, {eText})
+            Raise(f, "OnDragEnter", eFiles)
+            Raise(f, "OnDragEnter", eText)
             Assert.Equal(DragDropEffects.Copy, eFiles.Effect)
             Assert.Equal(DragDropEffects.None, eText.Effect)
         End Using
@@ -160,13 +164,12 @@ Public Class PlayerTests
     <Fact>
     Public Sub WheelMovesVolumeBy12Within0To100()
         Using f = NewPlayer()
-            Dim oWheel = GetType(Form).GetMethod("OnMouseWheel", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             Dim iStart As Integer = f.AxWindowsMediaPlayer1.settings.volume
-            oWheel.Invoke(f, {New MouseEventArgs(MouseButtons.None, 0, 0, 0, 120)})
+            Raise(f, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, 120))
             Assert.Equal(iStart + 12, f.AxWindowsMediaPlayer1.settings.volume)
-            oWheel.Invoke(f, {New MouseEventArgs(MouseButtons.None, 0, 0, 0, 1200)})
+            Raise(f, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, 1200))
             Assert.Equal(100, f.AxWindowsMediaPlayer1.settings.volume)
-            oWheel.Invoke(f, {New MouseEventArgs(MouseButtons.None, 0, 0, 0, -1200)})
+            Raise(f, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, -1200))
             Assert.Equal(0, f.AxWindowsMediaPlayer1.settings.volume)
         End Using
     End Sub
